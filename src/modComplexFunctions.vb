@@ -261,7 +261,9 @@ Module modComplexFunctions
     'Power function (z1 to the power z2)
     Public Function Power(ByVal z1 As Complex, ByVal z2 As Complex) As Complex
         ' The principal value comes through Ln, so every power and root here shares its branch cut
-        ' along the negative real axis.
+        ' along the negative real axis. Ln(0) is negative infinity, so a zero base with a positive
+        ' real exponent (Sqrt(0), arcSin(1)) is given zero here instead of NaN.
+        If z1.Re = 0 And z1.Im = 0 And z2.Re > 0 Then Return New Complex(0, 0)
         Return Exp(z2 * Ln(z1))
     End Function
     Public Function Power(ByVal z1 As Complex, ByVal z2 As Double) As Complex
@@ -375,9 +377,8 @@ Module modComplexFunctions
     ''' </summary>
     ''' <returns>String</returns>
     Public Function Rect2Polar(ByVal z As Complex) As String
-        ' The angle is in radians from Atan(Im/Re), so it stays within -pi/2..pi/2, and a number
-        ' and its negation get the same angle. 3+4i gives "5|0.927...".
-        Return Math.Sqrt(Math.Pow(z.Re, 2) + Math.Pow(z.Im, 2)) & "|" & Math.Atan(z.Im / z.Re)
+        ' The angle is in radians from Atan2(Im, Re), within -pi..pi. 3+4i gives "5|0.927...".
+        Return Math.Sqrt(Math.Pow(z.Re, 2) + Math.Pow(z.Im, 2)) & "|" & Math.Atan2(z.Im, z.Re)
     End Function
     ''' <summary>
     ''' Convert complex number from polar cordinate to rectangular

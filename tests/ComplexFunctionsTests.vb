@@ -33,8 +33,10 @@ Public Class ComplexFunctionsTests
     Public Sub InverseTrigFunctions()
         Near(Math.PI / 2, -1.3169579, arcSin(2.0))
         Near(Math.PI / 6, 0, arcSin(New Complex(0.5, 0)))
+        Near(Math.PI / 2, 0, arcSin(1.0))
         Near(0, -1.3169579, arcCos(2.0))
         Near(Math.PI / 3, 0, arcCos(New Complex(0.5, 0)))
+        Near(0, 0, arcCos(1.0))
         Near(Math.PI / 4, 0, arcTan(1.0))
         Near(0, Math.Log(3) / 2, arcTan(New Complex(0, 0.5)))
         Near(Math.PI / 4, 0, arcCot(1.0))
@@ -84,6 +86,7 @@ Public Class ComplexFunctionsTests
         Near(-1, 0, Exp(New Complex(0, Math.PI)))
         Near(0, 2, Sqrt(-4.0))
         Near(2, 1, Sqrt(z34))
+        Near(0, 0, Sqrt(0.0))
         Near(1, Math.Sqrt(3), Cubt(-8.0))
         Near(2, 0, Cubt(New Complex(8, 0)))
         Near(2, 0, Root(16.0, 4.0))
@@ -135,6 +138,7 @@ Public Class ComplexFunctionsTests
     Public Sub PolarAndRectangular()
         Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
         Assert.StartsWith("5|0.927", Rect2Polar(z34))
+        Assert.StartsWith("5|-2.214", Rect2Polar(-z34))
         Near(0, 2, Polar2Rect(New Complex(2, Math.PI / 2)))
     End Sub
 

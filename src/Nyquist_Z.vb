@@ -41,7 +41,7 @@ Public Class Nyquist_Z
         ZGC_Nyquist_Z.Size = New Size(Me.ClientRectangle.Width - 20, Me.ClientRectangle.Height - 20)
     End Sub
     'Resize the graph and save the form size
-    Private Sub Results_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+    Private Sub Nyquist_Z_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         SetSize()
         ' Stores the outer form size, border and title bar included, not the client size.
         nyquistZsize = Me.Size

@@ -7,7 +7,7 @@ Public Class Nyquist_Y
         'Set the size of the graphs
         SetSize()
     End Sub
-    'Creatge Graph
+    'Create Graph
     Private Sub CreateGraph(ByVal zgc As ZedGraph.ZedGraphControl)
         'Loads appropriate Zedgraph control with appropriate values
         Dim myPane As ZedGraph.GraphPane = zgc.GraphPane
@@ -17,8 +17,7 @@ Public Class Nyquist_Y
         myPane.YAxis.Title.Text = "-Y-Imaginary (mho)"
 
         'Sets colors
-        Dim chartFill As ZedGraph.Fill = New ZedGraph.Fill(System.Drawing.Color.White, System.Drawing.Color.Yellow, 45.0F)
-        myPane.Chart.Fill = chartFill
+        myPane.Chart.Fill = New ZedGraph.Fill(System.Drawing.Color.White, System.Drawing.Color.Yellow, 45.0F)
         myPane.Fill = New ZedGraph.Fill(System.Drawing.Color.White, System.Drawing.Color.Yellow, 45.0F)
 
         'Add Curves for data

@@ -7,7 +7,7 @@ Public Class Nyquist_Z
         'Set the size of the graphs
         SetSize()
     End Sub
-    'Creatge Graph
+    'Create Graph
     Private Sub CreateGraph(ByVal zgc As ZedGraph.ZedGraphControl)
         'Loads appropriate Zedgraph control with appropriate values
         Dim myPane As ZedGraph.GraphPane = zgc.GraphPane
@@ -17,8 +17,7 @@ Public Class Nyquist_Z
         myPane.YAxis.Title.Text = "-Z-Imaginary (ohm)"
 
         'Sets colors
-        Dim chartFill As ZedGraph.Fill = New ZedGraph.Fill(System.Drawing.Color.White, System.Drawing.Color.Turquoise, 45.0F)
-        myPane.Chart.Fill = chartFill
+        myPane.Chart.Fill = New ZedGraph.Fill(System.Drawing.Color.White, System.Drawing.Color.Turquoise, 45.0F)
         myPane.Fill = New ZedGraph.Fill(System.Drawing.Color.White, System.Drawing.Color.Turquoise, 45.0F)
 
         'Add Curves for data
